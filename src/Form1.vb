@@ -31,6 +31,7 @@ Public Class Form1
 
         'Read the contents to a string variable
         Dim strBounce As String = objReader.ReadToEnd
+        objReader.Close()
 
         'Pass the file contents string into
         'the bBounceX object
